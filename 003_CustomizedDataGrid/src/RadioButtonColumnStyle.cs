@@ -1,0 +1,154 @@
+using System;
+using System.Windows.Forms;
+using System.Drawing;
+
+namespace CustomizedDataGrid
+{
+	/// <summary>
+	/// Grid column that draws one radio marker per row from the row's text value, and raises Click
+	/// when the grid is hit in column 1.
+	/// </summary>
+	public class RadioButtonColumnStyle : DataGridColumnStyle 
+	{
+		#region Private Variables
+
+		private Size m_controlSize;
+        public delegate void RadioButtonColumnClickHandler(RadioButtonColumnEventArgs e);
+		private string m_MappingName;
+		public int ColumnNumber ;
+
+		#endregion
+
+		#region Constructor
+
+		public RadioButtonColumnStyle()
+		{
+            ControlSize = new Size(14, 14);
+            // Width starts at the preferred 75 pixels until a caller sets it.
+            Width = GetPreferredSize(null, null).Width;
+        }
+
+		#endregion
+
+		#region Properties
+
+		public string MappingName
+		{
+			get { return m_MappingName; }
+			// Kept locally as well, so the getter returns what was last set through this property.
+			set { base.MappingName = value; m_MappingName = value; }
+		}
+
+		public virtual Size ControlSize
+		{
+			get { return m_controlSize; }
+			set { m_controlSize = value; }
+		}
+
+		public event RadioButtonColumnClickHandler Click;
+
+		#endregion
+
+		#region GDI+ Drawing
+
+		protected override void Abort(int RowNum)
+		{
+
+		}
+
+		protected override bool Commit(CurrencyManager DataSource, int RowNum)
+		{
+			return true;
+		}
+
+		protected override void Edit(CurrencyManager Source, int Rownum, Rectangle Bounds, bool ReadOnly, string InstantText, bool CellIsVisible)
+		{
+
+		}
+
+		protected override int GetMinimumHeight()
+		{
+            return 16;
+		}
+
+		protected override int GetPreferredHeight(Graphics g, object Value)
+		{
+            return 16;
+		}
+
+		protected override Size GetPreferredSize(Graphics g, object Value)
+		{
+           Size arrowButtonSize = new Size(75, 16);
+            return arrowButtonSize;
+		}
+
+		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
+		{
+			Brush b = new SolidBrush(System.Drawing.Color.White);
+			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+		}
+
+		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
+		{
+			Brush b = new SolidBrush(System.Drawing.Color.White);
+			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+		}
+
+		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, Brush BackBrush, Brush ForeBrush, bool AlignToRight)
+		{
+
+			try
+			{
+
+                // The base call goes to the five-argument overload, which fills the cell white
+                // before the marker is drawn on top.
+                base.Paint(g, Bounds, Source, RowNum, BackBrush, ForeBrush, AlignToRight);
+				
+				object obj = this.GetColumnValueAtRow(Source, RowNum);
+				string val;
+				// Null and DBNull fall back to NullText, so such rows draw unchecked unless
+				// NullText is "Y".
+				val = ((obj != null && obj != System.DBNull.Value) ? obj.ToString() : NullText);
+
+				// Only the exact string "Y" checks the marker; "y" or any other text draws it
+				// unchecked. The marker sits 35 pixels in from the cell's left edge.
+				if (val == "Y" )
+                    ControlPaint.DrawRadioButton(g, Bounds.X+35, Bounds.Y , 20, 16, ButtonState.Checked);
+				else
+                    ControlPaint.DrawRadioButton(g, Bounds.X+35, Bounds.Y , 20,16, ButtonState.Normal);
+
+                 
+			}
+			catch (System.Exception) { }
+			
+		}
+
+		#endregion
+
+		#region Event Handling
+		protected override void SetDataGridInColumn(System.Windows.Forms.DataGrid value)
+		{
+			base.SetDataGridInColumn(value);
+			// Add a MouseDown handler. 
+			DataGridTableStyle.DataGrid.MouseDown += new System.Windows.Forms.MouseEventHandler(DataGrid_MouseDown);
+
+		}
+
+		// Test to see if the user clicked in column 1. 
+		private void DataGrid_MouseDown(object sender, System.Windows.Forms.MouseEventArgs e)
+		{
+			System.Windows.Forms.DataGrid.HitTestInfo hti = DataGridTableStyle.DataGrid.HitTest(e.X, e.Y);
+				// The row is passed on as hit-tested, so it can be -1 when the hit is outside the
+				// data rows.
+				if (hti.Column ==  1)
+				{
+					
+					Click(new RadioButtonColumnEventArgs(hti.Row , hti.Column));
+
+				}
+			}
+			
+		
+		#endregion
+	}
+}
