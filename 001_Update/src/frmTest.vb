@@ -186,6 +186,7 @@ Public Class frmTest
 
             ' SortOrder stores the integer ID, not the displayed text.
             col1.comboBox.ValueMember = "ID"
+            AddHandler col1.SelectionChanged, AddressOf ComboBox_SelectionChanged
 
 
             ts1.GridColumnStyles.Add(col1)

@@ -100,9 +100,9 @@ namespace CustomizedDataGrid
 			try
 			{
 
-                // The base call goes to the five-argument overload, which fills the cell white
-                // before the marker is drawn on top.
-                base.Paint(g, Bounds, Source, RowNum, BackBrush, ForeBrush, AlignToRight);
+                // The five-argument overload fills the cell white before the marker is drawn on
+                // top; Mono's base overload does not go there.
+                Paint(g, Bounds, Source, RowNum, AlignToRight);
 				
 				object obj = this.GetColumnValueAtRow(Source, RowNum);
 				string val;
@@ -129,7 +129,8 @@ namespace CustomizedDataGrid
 		protected override void SetDataGridInColumn(System.Windows.Forms.DataGrid value)
 		{
 			base.SetDataGridInColumn(value);
-			// Add a MouseDown handler. 
+			// Add a MouseDown handler, once the style stands in a grid. 
+			if (value != null)
 			DataGridTableStyle.DataGrid.MouseDown += new System.Windows.Forms.MouseEventHandler(DataGrid_MouseDown);
 
 		}

@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# Builds and starts a program of this repository under Mono:
+#   ./start.sh update URL DATE   the updater's prompt, as the add-in starts it
+#   ./start.sh update            the updater's attachment-grid test form
+#   ./start.sh grid              the grid demo
+set -e
+root=$(cd "$(dirname "$0")" && pwd)
+export MONO_IOMAP=all
+case "${1:-}" in
+  update)
+    shift
+    dotnet build -v q -nologo "$root/001_Update/src/Update.vbproj" >/dev/null
+    cd "$root/001_Update/src/bin/Debug/net48"
+    exec mono Update.exe "$@" ;;
+  grid)
+    dotnet build -v q -nologo "$root/003_CustomizedDataGrid/src/CustomizedDataGrid.csproj" >/dev/null
+    cd "$root/003_CustomizedDataGrid/src/bin/Debug/net48"
+    exec mono CustomizedDataGrid.exe ;;
+  *) echo "usage: $0 update [URL DATE] | grid" >&2; exit 2 ;;
+esac
