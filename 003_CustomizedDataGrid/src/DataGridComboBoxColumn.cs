@@ -9,7 +9,7 @@ namespace CustomizedDataGrid
 	/// the text of the comboBox item whose value it holds; a pick raises SelectionChanged with the
 	/// picked value, and the owner writes it back.
 	/// </summary>
-	public class DataGridComboBoxColumn : DataGridColumnStyle
+	public class DataGridComboBoxColumn : FlatLabelColumnStyle
 	{
 		public delegate void ComboBoxSelectionChangedHandler(string SelectedValue);
 
@@ -49,7 +49,7 @@ namespace CustomizedDataGrid
 
 		protected override void Edit(CurrencyManager Source, int Rownum, Rectangle Bounds, bool ReadOnly, string InstantText, bool CellIsVisible)
 		{
-			comboBox.SelectedValue = GetColumnValueAtRow(Source, Rownum);
+			comboBox.SelectedValue = base.GetColumnValueAtRow(Source, Rownum);
 			if (ReadOnly || !CellIsVisible || comboBox.Parent == null)
 				return;
 			Rectangle screen = DataGridTableStyle.DataGrid.RectangleToScreen(Bounds);
@@ -74,37 +74,19 @@ namespace CustomizedDataGrid
 		}
 
 		/// <summary>
-		/// The text of the item whose ValueMember equals the cell's value, or the value itself.
+		/// The text of the item whose ValueMember equals the cell's value, or the value itself; the
+		/// flat label paints it.
 		/// </summary>
-		private string GetDisplayText(object value)
+		protected override object GetColumnValueAtRow(CurrencyManager Source, int RowNum)
 		{
+			object value = base.GetColumnValueAtRow(Source, RowNum);
 			foreach (object item in comboBox.Items)
 			{
 				PropertyDescriptor property = TypeDescriptor.GetProperties(item).Find(comboBox.ValueMember, true);
 				if (property != null && object.Equals(property.GetValue(item), value))
 					return comboBox.GetItemText(item);
 			}
-			return (value == null || value == System.DBNull.Value) ? NullText : value.ToString();
-		}
-
-		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
-		{
-			Paint(g, Bounds, Source, RowNum, false);
-		}
-
-		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
-		{
-			Paint(g, Bounds, Source, RowNum, Brushes.White, Brushes.Black, AlignToRight);
-		}
-
-		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, Brush BackBrush, Brush ForeBrush, bool AlignToRight)
-		{
-			g.FillRectangle(BackBrush, Bounds);
-			StringFormat format = new StringFormat();
-			format.Alignment = (Alignment == HorizontalAlignment.Center) ? StringAlignment.Center : StringAlignment.Near;
-			SolidBrush textBrush = new SolidBrush(DataGridTableStyle.ForeColor);
-			g.DrawString(GetDisplayText(GetColumnValueAtRow(Source, RowNum)), DataGridTableStyle.DataGrid.Font, textBrush, Bounds, format);
-			textBrush.Dispose();
+			return value;
 		}
 	}
 }
