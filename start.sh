@@ -2,7 +2,7 @@
 # Builds and starts a program of this repository under Mono:
 #   ./start.sh update URL DATE   the updater's prompt, as the add-in starts it
 #   ./start.sh update            the updater's attachment-grid test form
-#   ./start.sh grid              the grid demo
+#   ./start.sh grid              the grid demo, with the SQL Server stand-in
 set -e
 root=$(cd "$(dirname "$0")" && pwd)
 export MONO_IOMAP=all
@@ -14,7 +14,12 @@ case "${1:-}" in
     exec mono Update.exe "$@" ;;
   grid)
     dotnet build -v q -nologo "$root/003_CustomizedDataGrid/src/CustomizedDataGrid.csproj" >/dev/null
+    if ! (exec 3<>/dev/tcp/localhost/1433) 2>/dev/null; then
+      python3 "$root/stubs/sqlserver/tds_server.py" & server=$!
+      trap 'kill $server' EXIT
+      sleep 1
+    fi
     cd "$root/003_CustomizedDataGrid/src/bin/Debug/net48"
-    exec mono CustomizedDataGrid.exe ;;
+    mono CustomizedDataGrid.exe ;;
   *) echo "usage: $0 update [URL DATE] | grid" >&2; exit 2 ;;
 esac

@@ -21,6 +21,7 @@ namespace CustomizedDataGrid
 		private System.Data.SqlClient.SqlCommand sqlUpdateCommand1;
 		private System.Data.SqlClient.SqlCommand sqlDeleteCommand1;
 		private System.Data.SqlClient.SqlDataAdapter sqlDataAdapter1;
+		private System.Data.SqlClient.SqlConnection sqlConnection1;
 
 		/// <summary>
 		/// Drops "\bin\Debug" so the images load from the project folder when running from that
@@ -54,6 +55,7 @@ namespace CustomizedDataGrid
 		private void FillDataGrid()
 		{
 				DataSet TmpDataSet = new System.Data.DataSet();
+				sqlDataAdapter1.Fill(TmpDataSet);
 				datasetCategories1.Merge(TmpDataSet);
 				RadioButtonColumnStyle radioButtonColumnStyleObject = null;
 				FlatLabelColumnStyle flatLabelColumnStyleObject = null;
@@ -80,8 +82,8 @@ namespace CustomizedDataGrid
 						{
 							if (datasetCategories1.Tables["Table"].Columns[i].ColumnName == "DeleteButton")
 							{
-								Bitmap button = new Bitmap(path+"\\Images\\deleteIcon.GIF");
-								Bitmap buttonPressed = new Bitmap(path+"\\Images\\deleteIcon.GIF");
+								Bitmap button = new Bitmap(System.IO.File.OpenRead(path+"\\Images\\deleteIcon.GIF"));
+								Bitmap buttonPressed = new Bitmap(System.IO.File.OpenRead(path+"\\Images\\deleteIcon.GIF"));
 
 								// i is the column's index in the data table. The button's hit test
 								// uses it, so it matches only while the grid columns keep the
@@ -136,13 +138,14 @@ namespace CustomizedDataGrid
 						}
 					}
 					dataViewCategories = datasetCategories1.Tables["Table"].DefaultView;
-					dataGrid1.DataSource =dataViewCategories;
 					dataGrid1.TableStyles.Clear();
 
 					// Rows are 25 pixels high, although the custom columns report 16 as their
-					// preferred height.
+					// preferred height. Mono sizes the rows when the source is set, so the style
+					// goes in first.
 					tableStyle.PreferredRowHeight=25;
 					dataGrid1.TableStyles.Add(tableStyle);
+					dataGrid1.DataSource =dataViewCategories;
 						
 				}
 				catch(Exception ee)
@@ -183,6 +186,8 @@ namespace CustomizedDataGrid
 			
 				CatName.Text=currentRow["CategoryName"].ToString();;
 				Description.Text=currentRow["Description"].ToString();;
+				// Mono's grid does not repaint for a changed value.
+				dataGrid1.Refresh();
 			}
 			catch(Exception ee)
 			{
@@ -222,6 +227,7 @@ namespace CustomizedDataGrid
 			this.sqlUpdateCommand1 = new System.Data.SqlClient.SqlCommand();
 			this.sqlDeleteCommand1 = new System.Data.SqlClient.SqlCommand();
 			this.sqlDataAdapter1 = new System.Data.SqlClient.SqlDataAdapter();
+			this.sqlConnection1 = new System.Data.SqlClient.SqlConnection();
 			((System.ComponentModel.ISupportInitialize)(this.dataGrid1)).BeginInit();
 			this.panel1.SuspendLayout();
 			((System.ComponentModel.ISupportInitialize)(this.datasetCategories1)).BeginInit();
@@ -237,6 +243,7 @@ namespace CustomizedDataGrid
 			this.dataGrid1.CaptionForeColor = System.Drawing.Color.White;
 			this.dataGrid1.CaptionVisible = false;
 			this.dataGrid1.DataMember = "";
+			this.dataGrid1.DataSource = this.dataViewCategories;
 			this.dataGrid1.ForeColor = System.Drawing.Color.White;
 			this.dataGrid1.GridLineColor = System.Drawing.Color.White;
 			this.dataGrid1.GridLineStyle = System.Windows.Forms.DataGridLineStyle.None;
@@ -295,6 +302,15 @@ namespace CustomizedDataGrid
 			// dataViewCategories
 			// 
 			this.dataViewCategories.Table = this.datasetCategories1.Categories;
+			// 
+			// sqlSelectCommand1
+			// 
+			this.sqlSelectCommand1.CommandText = "SELECT '' AS DeleteButton, 'N' AS RadioButton, CategoryName, Description FROM Categories";
+			this.sqlSelectCommand1.Connection = this.sqlConnection1;
+			// 
+			// sqlConnection1
+			// 
+			this.sqlConnection1.ConnectionString = "data source=localhost;initial catalog=Northwind;user id=sa;persist security info=False;packet size=4096";
 			// 
 			// sqlDataAdapter1
 			// 

@@ -111,11 +111,13 @@ namespace CustomizedDataGrid
 				val = ((obj != null && obj != System.DBNull.Value) ? obj.ToString() : NullText);
 
 				// Only the exact string "Y" checks the marker; "y" or any other text draws it
-				// unchecked. The marker sits 35 pixels in from the cell's left edge.
+				// unchecked. The marker sits 35 pixels in from the cell's left edge, or less where
+				// the cell is narrower, since Mono clips each cell.
+				int left = Bounds.X + System.Math.Min(35, Bounds.Width - 20);
 				if (val == "Y" )
-                    ControlPaint.DrawRadioButton(g, Bounds.X+35, Bounds.Y , 20, 16, ButtonState.Checked);
+                    ControlPaint.DrawRadioButton(g, left, Bounds.Y , 20, 16, ButtonState.Checked);
 				else
-                    ControlPaint.DrawRadioButton(g, Bounds.X+35, Bounds.Y , 20,16, ButtonState.Normal);
+                    ControlPaint.DrawRadioButton(g, left, Bounds.Y , 20,16, ButtonState.Normal);
 
                  
 			}
