@@ -11,6 +11,9 @@ case "${1:-}" in
     shift
     dotnet build -v q -nologo "$root/001_Update/src/Update.vbproj" >/dev/null
     cd "$root/001_Update/src/bin/Debug/net48"
+    # Windows Installer's stand-in on PATH; drive C: is a folder where the updater runs.
+    export PATH="$root/stubs/msiexec:$PATH"
+    mkdir -p "C:"
     exec mono Update.exe "$@" ;;
   grid)
     dotnet build -v q -nologo "$root/003_CustomizedDataGrid/src/CustomizedDataGrid.csproj" >/dev/null

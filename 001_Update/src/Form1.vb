@@ -54,6 +54,7 @@ Public Class Form1
             End If
             If System.IO.File.Exists(strPath) = False And flagProceed = False Then
                 'Creates new xml file
+                Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\FileTrac Upload Tool")
                 mXMLTextWriter = New XmlTextWriter(strPath, Encoding.Default)
                 mXMLTextWriter.WriteStartDocument()
                 mXMLTextWriter.WriteComment("UpdaterVersion")
@@ -156,7 +157,7 @@ Public Class Form1
 
                     lblStatus.Text = "Installing new version........"
 
-                    Dim myMSI As String = TargetFile.Substring(0, TargetFile.LastIndexOf("\") + 1) + "\" + MSIName
+                    Dim myMSI As String = Path.Combine(Path.GetDirectoryName(TargetFile), MSIName)
                     myMSI = " /i """ & myMSI & """ /qb"
 
                     mProcess = New System.Diagnostics.Process()
@@ -266,7 +267,7 @@ Public Class Form1
             If newConfig.Name = "appSettings" Then
                 For a As Integer = 0 To newConfig.ChildNodes.Count - 1
                     newNode = newConfig.ChildNodes(a)
-                    If exsitingconfig.OuterXml.IndexOf(newNode.Name) = -1 Then
+                    If exsitingconfig.SelectSingleNode("add[@key='" & newNode.Attributes("key").Value & "']") Is Nothing Then
                         importNode = xmlDoc.ImportNode(newNode, True)
                         exsitingconfig.AppendChild(importNode)
                         append = True

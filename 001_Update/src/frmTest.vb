@@ -186,6 +186,7 @@ Public Class frmTest
 
             ' SortOrder stores the integer ID, not the displayed text.
             col1.comboBox.ValueMember = "ID"
+            col1.comboBox.DisplayMember = "Values"
             AddHandler col1.SelectionChanged, AddressOf ComboBox_SelectionChanged
 
 
@@ -206,13 +207,16 @@ Public Class frmTest
         End Try
     End Sub
     Private Sub RadioColumnStyle_Click(ByVal e As CustomizedDataGrid.RadioButtonColumnEventArgs)
-        ' Every second call only clears the flag and does nothing else, so a row change runs once
-        ' for each pair of calls. PrevRowIndex is stored even when the index is out of range.
+        ' Mono raises one call for each click, and each call handles it; the flag stays False.
+        ' PrevRowIndex is stored even when the index is out of range.
         If flagClickCalled = False Then
 
             Dim PrevValue As String
             Dim dt As DataTable = dgAttachments.DataSource
             If e.RowIndex > -1 And e.RowIndex < dt.Rows.Count Then
+                ' Mono commits the current cell's pending edit after this handler, over the values
+                ' set here; moving to the clicked cell first commits it before.
+                dgAttachments.CurrentCell = New DataGridCell(e.RowIndex, 1)
                 PrevValue = dt.Rows(e.RowIndex).Item("Report").ToString()
                 ' At most one row ends up marked "Y". Every row is reset before the clicked row is
                 ' set.
@@ -233,7 +237,6 @@ Public Class frmTest
                 End If
                 dgAttachments.Refresh()
             End If
-            flagClickCalled = True
             PrevRowIndex = e.RowIndex
         Else
             flagClickCalled = False

@@ -29,6 +29,8 @@ namespace CustomizedDataGrid
 		{
 			if (SelectionChanged != null && comboBox.SelectedValue != null)
 				SelectionChanged(comboBox.SelectedValue.ToString());
+			// The owner has written the value back; Mono's grid does not repaint for it.
+			DataGridTableStyle.DataGrid.Invalidate();
 		}
 
 		protected override void Abort(int RowNum)
@@ -49,6 +51,9 @@ namespace CustomizedDataGrid
 
 		protected override void Edit(CurrencyManager Source, int Rownum, Rectangle Bounds, bool ReadOnly, string InstantText, bool CellIsVisible)
 		{
+			// Mono hands the grid the click that picks from the open list, and the grid edits again.
+			if (comboBox.DroppedDown)
+				return;
 			comboBox.SelectedValue = base.GetColumnValueAtRow(Source, Rownum);
 			if (ReadOnly || !CellIsVisible || comboBox.Parent == null)
 				return;

@@ -3,6 +3,9 @@ using System.Drawing;
 using System.Windows.Forms;
 using Xunit;
 
+// WinForms and the fonts under it are not for two threads at once.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace CustomizedDataGrid.Tests
 {
 	public class ColumnStyleTests
