@@ -63,8 +63,28 @@ Partial Public Class Connect
     ''' </summary>
     Public Sub OnStartupComplete(ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnStartupComplete
         explorer = applicationObject.ActiveExplorer()
+        Helper.RemoveLogFiles()
         RemoveMenubar()
         AddMenuBar()
+    End Sub
+
+    ''' <summary>
+    ''' Adds the Upload and View Queue buttons to the Standard bar and follows the explorer's
+    ''' selection; AppExit runs at the process's exit in case the host never disconnects.
+    ''' </summary>
+    Private Sub AddMenuBar()
+        menuBar = explorer.CommandBars("Standard")
+        buttonOne = CType(menuBar.Controls.Add(Microsoft.Office.Core.MsoControlType.msoControlButton, System.Type.Missing, System.Type.Missing, System.Type.Missing, True), Microsoft.Office.Core.CommandBarButton)
+        buttonOne.Caption = "Upload"
+        buttonOne.Tag = menuTag
+        AddHandler buttonOne.Click, AddressOf ButtonOne_Click
+        btnViewQueue = CType(menuBar.Controls.Add(Microsoft.Office.Core.MsoControlType.msoControlButton, System.Type.Missing, System.Type.Missing, System.Type.Missing, True), Microsoft.Office.Core.CommandBarButton)
+        btnViewQueue.Caption = "View Queue"
+        btnViewQueue.Tag = menuViewQueueTag
+        AddHandler btnViewQueue.Click, AddressOf btnViewQueue_Click
+        AddHandler explorer.SelectionChange, AddressOf explorer_SelectionChange
+        AddHandler explorer.FolderSwitch, AddressOf explorer_folderSwitch
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf AppExit
     End Sub
     ''' <summary>
     ''' AppExit also calls this with Nothing arguments, so neither RemoveMode nor custom may be
@@ -124,8 +144,7 @@ Partial Public Class Connect
         Implements Extensibility.IDTExtensibility2.OnConnection
         applicationObject = CType(application, Microsoft.Office.Interop.Outlook.Application)
         addInInstance = addInInst
-        ' This stores the add-in instance, not the Outlook application object.
-        Helper.ApplicationObject = addInInstance 'Setting the object to Helper class so that we can use it anywhere in our application
+        Helper.ApplicationObject = applicationObject 'Setting the object to Helper class so that we can use it anywhere in our application
     End Sub
 
     Public Sub AppExit(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -225,7 +244,7 @@ Partial Public Class Connect
         count = 0
     End Sub
 
-    Private Function GetCurrentVersionValue() As String
+    Friend Shared Function GetCurrentVersionValue() As String
         Dim result As String = ""
         Dim workflowFoundFlag As Boolean = False
         Dim fileFullPath As String = Helper.AddInInstallFolder & "\" & "Outlook.dll.config"
