@@ -11,7 +11,7 @@ if [ -n "$need" ]; then
 fi
 export MONO_IOMAP=all
 passed=0; failed=0; status=0
-for proj in 003_CustomizedDataGrid/tests/CustomizedDataGrid.Tests.csproj 001_Update/tests/Update.Tests.vbproj; do
+for proj in 003_CustomizedDataGrid/tests/CustomizedDataGrid.Tests.csproj 001_Update/tests/Update.Tests.vbproj 002_Outlook/tests/Outlook.Tests.vbproj; do
   out=$(xvfb-run -a dotnet test "$proj" 2>&1); rc=$?
   echo "$out"
   line=$(echo "$out" | grep -E "(Passed|Failed)! +- " | tail -1)
