@@ -78,13 +78,20 @@ Public Class frmAddIn
     End Function
 
     ''' <summary>
+    ''' What SaveToQueue wrote in the queued folder's Upload.xml.
+    ''' </summary>
+    Friend Shared Function ReadQueued(ByVal folder As String) As DataRow
+        Dim upload As New DataTable
+        upload.ReadXml(folder & "\Upload.xml")
+        Return upload.Rows(0)
+    End Function
+
+    ''' <summary>
     ''' Sends a queued folder with UploadAttachment; a sent email leaves the queue.
     ''' </summary>
     Friend Shared Function SendQueued(ByVal folder As String) As Boolean
         Try
-            Dim upload As New DataTable
-            upload.ReadXml(folder & "\Upload.xml")
-            Dim row As DataRow = upload.Rows(0)
+            Dim row As DataRow = ReadQueued(folder)
             If frmLogin.NewService().UploadAttachment(Helper.CompanyID, Helper.Username, Helper.Password, folder, "", CStr(Helper.UploadOption), Helper.AcId, _
                     CStr(row("FileClaim")), CStr(row("Number")), CStr(row("Subject")), CStr(Helper.UploadEmailBody), "", "", CStr(row("Attachments")), CDate(row("ReportDate")), "") Then
                 Directory.Delete(folder, True)

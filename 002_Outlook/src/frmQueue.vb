@@ -23,9 +23,7 @@ Public Class frmQueue
             If Path.GetFileName(store).StartsWith("store") Then
                 For Each folder As String In Directory.GetDirectories(store)
                     If File.Exists(folder & "\Upload.xml") Then
-                        Dim upload As New DataTable
-                        upload.ReadXml(folder & "\Upload.xml")
-                        Dim row As DataRow = upload.Rows(0)
+                        Dim row As DataRow = frmAddIn.ReadQueued(folder)
                         Dim item As New ListViewItem(New String() {CStr(row("Subject")), CStr(row("FileClaim")), CStr(row("Number")), CDate(row("ReportDate")).ToString()})
                         item.Tag = folder
                         lvQueue.Items.Add(item)

@@ -158,6 +158,16 @@ Public Class AddInTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The state that a login leaves, with this password.
+    ''' </summary>
+    Private Shared Sub LoggedIn(ByVal password As String)
+        Helper.Username = "jdoe"
+        Helper.Password = password
+        Helper.CompanyID = "ACME"
+        Helper.AcId = 101
+    End Sub
+
     Private Function Upload(ByVal host As OutlookHost.HostForm, ByVal number As String) As List(Of String)
         Press(host, "Upload")
         Dim form As frmAddIn = OpenForm(Of frmAddIn)()
@@ -169,10 +179,7 @@ Public Class AddInTests
     <Fact>
     Public Sub UploadSendsTheSelectedEmailsWithAttachmentsToTheClaim()
         Using host As OutlookHost.HostForm = NewHost()
-            Helper.Username = "jdoe"
-            Helper.Password = "secret"
-            Helper.CompanyID = "ACME"
-            Helper.AcId = 101
+            LoggedIn("secret")
             Assert.Equal({"Please enter the File or Claim number."}, Upload(host, ""))
             OpenForm(Of frmAddIn)().Close()
             host.Mails.SetSelected(0, True)
@@ -189,10 +196,7 @@ Public Class AddInTests
     <Fact>
     Public Sub RefusedUploadWaitsInTheQueueAndIsSentOrDeletedFromIt()
         Using host As OutlookHost.HostForm = NewHost()
-            Helper.Username = "jdoe"
-            Helper.Password = "not the password"
-            Helper.CompanyID = "ACME"
-            Helper.AcId = 101
+            LoggedIn("not the password")
             host.Mails.SelectedIndex = 0
             host.Mails.ClearSelected()
             host.Mails.SetSelected(1, True)
