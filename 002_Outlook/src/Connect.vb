@@ -169,6 +169,8 @@ Partial Public Class Connect
     End Sub
 
     Public Sub ButtonOne_Click(ByVal buttonControl As Microsoft.Office.Core.CommandBarButton, ByRef Cancel As Boolean)
+        ' Upload asks for the upload form, whatever a View Queue login left behind.
+        Helper.ViewQueue = False
 
         ' The user counts as logged out only when both name and password are empty.
         If (Helper.Username = "" AndAlso Helper.Password = "") Then

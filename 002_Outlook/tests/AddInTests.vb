@@ -145,6 +145,8 @@ Public Class AddInTests
     <Fact>
     Public Sub LoginRefusesEmptyFieldsAndWrongPasswordsThenOpensTheUploadForm()
         Using host As OutlookHost.HostForm = NewHost()
+            Press(host, "View Queue")
+            Find(Of Button)(OpenForm(Of frmLogin)(), "btnCancel").PerformClick()
             Press(host, "Upload")
             Assert.Equal({"Please enter Company ID, User Name and Password."}, Login(""))
             Assert.Equal({"Invalid Company ID, User Name or Password."}, Login("wrong"))
