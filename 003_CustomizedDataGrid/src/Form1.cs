@@ -301,6 +301,7 @@ namespace CustomizedDataGrid
 			// 
 			// dataViewCategories
 			// 
+			this.dataViewCategories.AllowNew = false;
 			this.dataViewCategories.Table = this.datasetCategories1.Categories;
 			// 
 			// sqlSelectCommand1

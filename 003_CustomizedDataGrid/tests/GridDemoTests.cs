@@ -88,6 +88,7 @@ namespace CustomizedDataGrid.Tests
 				Assert.IsType<RadioButtonColumnStyle>(columns[1]);
 				Assert.Equal(Color.Brown, ((FlatLabelColumnStyle)columns["Description"]).linecolor);
 				Assert.Equal(25, grid.TableStyles[0].PreferredRowHeight);
+				Assert.Equal(grid.GetCellBounds(1, 2).Height, grid.GetCellBounds(0, 2).Height);
 			}
 		}
 
