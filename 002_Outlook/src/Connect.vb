@@ -100,7 +100,8 @@ Partial Public Class Connect
         Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "OnDisconnection", "")
 
         If mIsUpdate Then
-            Dim fileArp As String = Helper.PublicDocumentFolder
+            Dim fileArp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OutlookAddIn")
+            Directory.CreateDirectory(fileArp)
             Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "IsUpdate='True'", "")
 
             ' File.Copy without the overwrite flag throws when the target exists, so any older
@@ -115,8 +116,8 @@ Partial Public Class Connect
 
             Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "Deleted files if exists", "")
 
-            ' The updater and its zip library are started from the shared public folder rather
-            ' than from the add-in's own directory.
+            ' The updater and its zip library are started from the user's own application data
+            ' folder, which other users cannot write, rather than from the add-in's own directory.
             File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "Update.exe"), Path.Combine(fileArp, "Update.exe"))
 
             File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "ICSharpCode.SharpZipLib.dll"), Path.Combine(fileArp, "ICSharpCode.SharpZipLib.dll"))

@@ -235,8 +235,9 @@ Public Class AddInTests
             Assert.Equal("2027-01-15", Connect.UpdateDate)
             host.Close()
         End Using
-        Assert.True(File.Exists(Path.Combine(Helper.PublicDocumentFolder, "Update.exe")))
-        Assert.True(File.Exists(Path.Combine(Helper.PublicDocumentFolder, "ICSharpCode.SharpZipLib.dll")))
+        Dim updaterFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OutlookAddIn")
+        Assert.True(File.Exists(Path.Combine(updaterFolder, "Update.exe")))
+        Assert.True(File.Exists(Path.Combine(updaterFolder, "ICSharpCode.SharpZipLib.dll")))
         For i As Integer = 1 To 100
             If File.Exists(log) AndAlso File.ReadAllLines(log).Skip(before).Contains("URL = http://localhost:49249/download/OutlookSetup.zip") Then Exit For
             Thread.Sleep(100)
