@@ -456,17 +456,17 @@ Friend Class Helper
         End If
 
         If Not blnFound Then
-            If configFile.AppSettings.Settings.Count = 1 Then
-                SaveSettingsNew(strStoreID, 1)
+            If configFile.AppSettings.Settings.Count = 0 Then
+                SaveSetting(strStoreID, 1)
                 strLocation = "Store1"
             Else
                 If KeyValues.Length = 0 Then
-                    SaveSettingsNew(strStoreID, 1)
+                    SaveSetting(strStoreID, 1)
                     strLocation = "Store" & 1
                 Else
                     ' The new number is the last listed entry's value plus one, so entries are
                     ' assumed to be listed in increasing order.
-                    SaveSettingsNew(strStoreID, CInt(configFile.AppSettings.Settings(KeyValues(configFile.AppSettings.Settings.Count - 1)).Value) + 1)
+                    SaveSetting(strStoreID, CInt(configFile.AppSettings.Settings(KeyValues(configFile.AppSettings.Settings.Count - 1)).Value) + 1)
                     ' "&" binds looser than "+", so the number is added before concatenation. A
                     ' last value of 3 gives "Store4", not "Store31".
                     strLocation = "Store" & CInt(configFile.AppSettings.Settings(KeyValues(configFile.AppSettings.Settings.Count - 1)).Value) + 1
@@ -772,6 +772,8 @@ Friend Class Helper
         ' This is the horizontal DPI of the screen device context as text, for example "96" or
         ' "120".
         GetDPI = moGraphics.DpiX.ToString
+        moGraphics.Dispose()
+        ReleaseDC(IntPtr.Zero, lDC)
     End Function
 
     Public Shared Sub SetProxyObject()

@@ -269,9 +269,10 @@ Public Class AddInTests
         Assert.Equal("store1", Helper.GetStroreLocationNew("0A1B"))
         File.WriteAllText(Path.Combine(Helper.GetPath(), "Store.xml"), "<configuration><appSettings /></configuration>")
         Helper.SaveSetting("A", 1)
-        Helper.SaveSetting("B", 2)
+        Assert.Equal("Store2", Helper.GetStroreLocation("B"))
         Assert.Equal("Store2", Helper.GetStroreLocation("B"))
         Assert.Equal("Store3", Helper.GetStroreLocation("C"))
+        Assert.Equal("Store4", Helper.GetStroreLocation("D"))
     End Sub
 
     <Fact>
