@@ -13,9 +13,8 @@ case "${1:-}" in
     shift
     dotnet build -v q -nologo "$root/001_Update/src/Update.vbproj" >/dev/null
     cd "$root/001_Update/src/bin/Debug/net48"
-    # Windows Installer's stand-in on PATH; drive C: is a folder where the updater runs.
+    # Windows Installer's stand-in on PATH.
     export PATH="$root/stubs/msiexec:$PATH"
-    mkdir -p "C:"
     exec mono Update.exe "$@" ;;
   grid)
     dotnet build -v q -nologo "$root/003_CustomizedDataGrid/src/CustomizedDataGrid.csproj" >/dev/null
@@ -34,9 +33,8 @@ case "${1:-}" in
     dotnet build -v q -nologo "$root/stubs/outlookhost/OutlookHost.vbproj" >/dev/null
     dotnet build -v q -nologo "$root/002_Outlook/src/Outlook.vbproj" >/dev/null
     # The add-in's folders lie at the root, as on drive C: (CommonDocuments is empty under Mono);
-    # the updater it starts finds Windows Installer's stand-in on PATH and C: there too.
+    # the updater it starts finds Windows Installer's stand-in on PATH.
     export PATH="$root/stubs/msiexec:$PATH"
-    mkdir -p "/C:"
     cd /
     exec mono "$root/stubs/outlookhost/bin/Debug/net48/OutlookHost.exe" "${1:-$root/002_Outlook/src/bin/Debug/net48}" "${2:-$HOME/Mailbox}" ;;
   *) echo "usage: $0 update [URL DATE] | grid | service | outlook [ADDIN [MAILBOX]]" >&2; exit 2 ;;

@@ -67,6 +67,7 @@ Public Class Form1
                 mXMLTextWriter.Flush()
             End If
         Catch ex As Exception
+            Throw
         Finally
             If Not mXMLTextWriter Is Nothing Then
                 mXMLTextWriter.Close()
@@ -152,7 +153,9 @@ Public Class Form1
 
                     If File.Exists(TargetFile) Then
                         lblStatus.Text = "Extracting the files........"
-                        Me.UnZipFile(TargetFile, True)
+                        If Not Me.UnZipFile(TargetFile, True) Then
+                            Throw New Exception("The update package could not be extracted.")
+                        End If
                     End If
 
                     lblStatus.Text = "Installing new version........"
@@ -165,6 +168,10 @@ Public Class Form1
                     mProcess.StartInfo.Arguments = myMSI
                     mProcess.Start()
                     mProcess.WaitForExit()
+                    ' 3010 is a success that asks for a restart.
+                    If mProcess.ExitCode <> 0 AndAlso mProcess.ExitCode <> 3010 Then
+                        Throw New Exception("Installing the new version failed with code " & mProcess.ExitCode & ".")
+                    End If
                     mProcess.Close()
                     mProcess = Nothing
                     lblStatus.Text = "Updating config file........"
@@ -236,6 +243,7 @@ Public Class Form1
             fastZip = New FastZip()
             fastZip.ExtractZip(pZipFilePath, Path.GetDirectoryName(pZipFilePath), "")
             fastZip = Nothing
+            status = True
             If deleteZipFile = True Then
                 Try
                     System.IO.File.Delete(pZipFilePath)
@@ -295,14 +303,15 @@ Public Class Form1
                 append = True
             End If
             If (append = True) Then
-                xmlDoc.Save("C:\Outlook.dll.config")
+                xmlDoc.Save(OriginalConfig & ".merged")
                 xmlDoc = Nothing
                 xmlNewServerDoc = Nothing
                 System.IO.File.Delete(OriginalConfig)
-                System.IO.File.Copy("C:\Outlook.dll.config", OriginalConfig, True)
-                System.IO.File.Delete("C:\Outlook.dll.config")
+                System.IO.File.Copy(OriginalConfig & ".merged", OriginalConfig, True)
+                System.IO.File.Delete(OriginalConfig & ".merged")
             End If
         Catch ex As Exception
+            Throw
         Finally
             xmlDoc = Nothing
             xmlNewServerDoc = Nothing

@@ -85,23 +85,11 @@ Public Class UpdaterTests
         Return zipFile
     End Function
 
-    <Fact>
-    Public Sub ProceedDownloadsInstallsAndMergesTheConfig()
-        ' Windows Installer's stand-in on PATH, and drive C: as a folder where the updater runs.
-        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(root, "stubs"))
-            root = Path.GetDirectoryName(root)
-        End While
-        Environment.SetEnvironmentVariable("PATH", Path.Combine(root, "stubs", "msiexec") & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Directory.CreateDirectory("C:")
-
-        Directory.CreateDirectory(InstallFolder)
-        File.WriteAllText(Path.Combine(InstallFolder, "Outlook.dll.config"), Config("<add key=""ProxyServer"" value=""proxy.local"" />", "1.0"))
-        Dim work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(work)
-        Dim msi As String = Zip("Outlook.dll.config", Text.Encoding.UTF8.GetBytes(Config("<add key=""ProxyServer"" value="""" /><add key=""NewKey"" value=""new"" />", "2.0")), Path.Combine(work, "OutlookSetup.msi"))
-        Dim package As Byte() = File.ReadAllBytes(Zip("OutlookSetup.msi", File.ReadAllBytes(msi), Path.Combine(work, "OutlookSetup.zip")))
-
+    ''' <summary>
+    ''' Serves the package over HTTP on this machine, presses Proceed and returns the messages shown;
+    ''' the prompt closes when the update succeeds and stays open when it fails.
+    ''' </summary>
+    Private Shared Function Proceed(ByVal package As Byte(), ByVal succeeds As Boolean) As List(Of String)
         Dim listener As New HttpListener()
         Dim port As Integer = New Random().Next(20000, 40000)
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
@@ -116,32 +104,57 @@ Public Class UpdaterTests
         AddHandler closer.Tick, Sub()
                                     For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         If open.GetType().Name = "MessageBoxForm" Then
-                                            messages.Add(open.Text)
+                                            messages.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
                                             open.Close()
                                         End If
                                     Next
                                 End Sub
         closer.Start()
         Try
-            Dim form As Update.Form1 = Open("http://127.0.0.1:" & port & "/OutlookSetup.zip", Date.Today.AddMonths(1))
-            Find(Of Button)(form, "btnNext").PerformClick()
-            Assert.Equal({"FileTrac- Outlook Addin Update"}, messages)
-            Assert.True(form.IsDisposed)
+            Using form As Update.Form1 = Open("http://127.0.0.1:" & port & "/OutlookSetup.zip", Date.Today.AddMonths(1))
+                Find(Of Button)(form, "btnNext").PerformClick()
+                Assert.Equal(succeeds, form.IsDisposed)
+            End Using
         Finally
             closer.Stop()
             listener.Close()
         End Try
+        Return messages
+    End Function
+
+    <Fact>
+    Public Sub ProceedDownloadsInstallsAndMergesTheConfig()
+        ' Windows Installer's stand-in on PATH.
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(root, "stubs"))
+            root = Path.GetDirectoryName(root)
+        End While
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(root, "stubs", "msiexec") & ":" & Environment.GetEnvironmentVariable("PATH"))
+
+        Directory.CreateDirectory(InstallFolder)
+        File.WriteAllText(Path.Combine(InstallFolder, "Outlook.dll.config"), Config("<add key=""ProxyServer"" value=""proxy.local"" />", "1.0"))
+        Dim work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(work)
+        Dim msi As String = Zip("Outlook.dll.config", Text.Encoding.UTF8.GetBytes(Config("<add key=""ProxyServer"" value="""" /><add key=""NewKey"" value=""new"" />", "2.0")), Path.Combine(work, "OutlookSetup.msi"))
+        Dim package As Byte() = File.ReadAllBytes(Zip("OutlookSetup.msi", File.ReadAllBytes(msi), Path.Combine(work, "OutlookSetup.zip")))
+
+        Assert.Equal({"Update is completed successfully..."}, Proceed(package, True))
         Dim merged As New XmlDocument()
         merged.Load(Path.Combine(InstallFolder, "Outlook.dll.config"))
         Assert.Equal("2.0", merged.SelectSingleNode("/configuration/Version/ver").InnerText)
         Assert.Equal("proxy.local", merged.SelectSingleNode("/configuration/appSettings/add[@key='ProxyServer']/@value").Value)
         Assert.Equal("new", merged.SelectSingleNode("/configuration/appSettings/add[@key='NewKey']/@value").Value)
         Assert.False(File.Exists(ChoiceFile))
+
+        ' A package that is no zip, and one whose installer fails, end in an error, not in success.
+        Assert.StartsWith("The update package could not be extracted.", Proceed(Text.Encoding.UTF8.GetBytes("no zip"), False).Single())
+        File.WriteAllText(Path.Combine(InstallFolder, "Outlook.dll.config"), Config("", "1.0"))
+        Dim badInstaller As Byte() = File.ReadAllBytes(Zip("OutlookSetup.msi", Text.Encoding.UTF8.GetBytes("no msi"), Path.Combine(work, "bad.zip")))
+        Assert.StartsWith("Installing the new version failed with code 1.", Proceed(badInstaller, False).Single())
     End Sub
 
     <Fact>
     Public Sub CheckConfigKeepsAndAddsKeysAndReplacesOrAppendsTheVersion()
-        Directory.CreateDirectory("C:")
         Dim work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(work)
         Dim original As String = Path.Combine(work, "old.config")
@@ -162,6 +175,7 @@ Public Class UpdaterTests
             merged.Load(original)
             Assert.Equal("2.0", merged.SelectSingleNode("/configuration/Version/ver").InnerText)
             Assert.Equal(1, merged.SelectNodes("//add[@key='A']").Count)
+            Assert.Throws(Of TargetInvocationException)(Sub() checkConfig.Invoke(form, New Object() {original, Path.Combine(work, "missing.config")}))
         End Using
         Directory.Delete(work, True)
     End Sub
