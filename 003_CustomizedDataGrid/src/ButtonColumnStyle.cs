@@ -94,13 +94,13 @@ namespace CustomizedDataGrid
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
 		{
-			Brush b = new SolidBrush(System.Drawing.Color.White);
+			Brush b = Brushes.White;
 			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 		
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
 		{
-			Brush b = new SolidBrush(System.Drawing.Color.White);
+			Brush b = Brushes.White;
 			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
@@ -122,7 +122,7 @@ namespace CustomizedDataGrid
 		/// </summary>
 		private void DrawButton(Graphics g, Bitmap bm, Rectangle bounds, int row)
 		{
-			Brush b = new SolidBrush(System.Drawing.Color.White);
+			Brush b = Brushes.White;
 			g.FillRectangle(b, bounds.X, bounds.Y, bounds.Width, bounds.Height);
 			if(bounds.Width >= bm.Width && bounds.Height >= bm.Height)
 			{
@@ -134,11 +134,11 @@ namespace CustomizedDataGrid
 			}
 			else if(bounds.Width < bm.Width&& bounds.Height >= bm.Height)
 			{
-			g.DrawImage(bm, bounds.Left+(bounds.Width / 2 - bm.Width / 2),bounds.Top , bounds.Width, bm.Height);
+			g.DrawImage(bm, bounds.Left,bounds.Top , bounds.Width, bm.Height);
 			}
 			else
 			{
-						g.DrawImage(bm, bounds.Left+(bounds.Width / 2 - bm.Width / 2),bounds.Top , bounds.Width, bounds.Height);
+						g.DrawImage(bm, bounds.Left,bounds.Top , bounds.Width, bounds.Height);
 			}
 		}
         
@@ -153,8 +153,9 @@ namespace CustomizedDataGrid
                 DataGrid.HitTestInfo hti = currentGrid.HitTest(new Point(e.X, e.Y));
                 bool buttonClicked = (hti.Column == _columnNum && hti.Row > -1);
 
-                // Cleared on every release, even outside this column, so a press dragged away does
-                // not stay drawn as pressed.
+                // Cleared on every release, even outside this column, and the pressed cell redrawn,
+                // so a press dragged away does not stay drawn as pressed.
+                if (_pressedRow > -1) currentGrid.Invalidate(currentGrid.GetCellBounds(_pressedRow, _columnNum));
                 _pressedRow = -1;
 
                 Rectangle rect = new Rectangle(0, 0, 0, 0);

@@ -56,6 +56,8 @@ namespace CustomizedDataGrid
 		{
 				DataSet TmpDataSet = new System.Data.DataSet();
 				sqlDataAdapter1.Fill(TmpDataSet);
+				// A later fill replaces the rows of the one before rather than adding them again.
+				if (datasetCategories1.Tables.Contains("Table")) datasetCategories1.Tables["Table"].Clear();
 				datasetCategories1.Merge(TmpDataSet);
 				RadioButtonColumnStyle radioButtonColumnStyleObject = null;
 				FlatLabelColumnStyle flatLabelColumnStyleObject = null;
@@ -138,6 +140,20 @@ namespace CustomizedDataGrid
 						}
 					}
 					dataViewCategories = datasetCategories1.Tables["Table"].DefaultView;
+					// The styles of an earlier fill leave the grid's mouse events and this form's
+					// handlers, so they no longer act on the new rows.
+					foreach (DataGridTableStyle oldStyle in dataGrid1.TableStyles)
+						foreach (DataGridColumnStyle oldColumn in oldStyle.GridColumnStyles)
+						{
+							if (oldColumn is ButtonColumnStyle)
+							{
+								dataGrid1.MouseDown -= new MouseEventHandler(((ButtonColumnStyle)oldColumn).HandleMouseDown);
+								dataGrid1.MouseUp -= new MouseEventHandler(((ButtonColumnStyle)oldColumn).HandleMouseUp);
+								dataGrid1.MouseMove -= new MouseEventHandler(((ButtonColumnStyle)oldColumn).HandleMouseMove);
+							}
+							else if (oldColumn is RadioButtonColumnStyle)
+								((RadioButtonColumnStyle)oldColumn).Click -= new RadioButtonColumnStyle.RadioButtonColumnClickHandler(RadioColumnStyle_Click);
+						}
 					dataGrid1.TableStyles.Clear();
 
 					// Rows are 25 pixels high, although the custom columns report 16 as their
@@ -205,8 +221,10 @@ namespace CustomizedDataGrid
 					this.BindingContext[dataViewCategories].EndCurrentEdit();
 
 				}
-				catch(Exception)
-				{}
+				catch(Exception ee)
+				{
+					MessageBox.Show(ee.Message);
+				}
 		}
 		#region Designer generated code
 		/// <summary>

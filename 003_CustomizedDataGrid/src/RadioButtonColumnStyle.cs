@@ -15,6 +15,7 @@ namespace CustomizedDataGrid
 		private Size m_controlSize;
         public delegate void RadioButtonColumnClickHandler(RadioButtonColumnEventArgs e);
 		private string m_MappingName;
+		private System.Windows.Forms.DataGrid m_grid;
 		public int ColumnNumber ;
 
 		#endregion
@@ -84,13 +85,13 @@ namespace CustomizedDataGrid
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
 		{
-			Brush b = new SolidBrush(System.Drawing.Color.White);
+			Brush b = Brushes.White;
 			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
 		{
-			Brush b = new SolidBrush(System.Drawing.Color.White);
+			Brush b = Brushes.White;
 			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
@@ -130,7 +131,11 @@ namespace CustomizedDataGrid
 		#region Event Handling
 		protected override void SetDataGridInColumn(System.Windows.Forms.DataGrid value)
 		{
+			// The handler leaves the grid it was added to before, so handlers don't pile up.
+			if (m_grid != null)
+			m_grid.MouseDown -= new System.Windows.Forms.MouseEventHandler(DataGrid_MouseDown);
 			base.SetDataGridInColumn(value);
+			m_grid = value;
 			// Add a MouseDown handler, once the style stands in a grid. 
 			if (value != null)
 			DataGridTableStyle.DataGrid.MouseDown += new System.Windows.Forms.MouseEventHandler(DataGrid_MouseDown);
@@ -146,7 +151,7 @@ namespace CustomizedDataGrid
 				if (hti.Column ==  1)
 				{
 					
-					Click(new RadioButtonColumnEventArgs(hti.Row , hti.Column));
+					if (Click != null) Click(new RadioButtonColumnEventArgs(hti.Row , hti.Column));
 
 				}
 			}

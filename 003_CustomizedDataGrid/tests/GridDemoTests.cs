@@ -114,7 +114,10 @@ namespace CustomizedDataGrid.Tests
 			DataGrid grid;
 			using (Form1 form = OpenFilled(out grid))
 			{
+				// Filled a second time: the rows and the button of the first fill are replaced.
+				Field<Button>(form, "button1").PerformClick();
 				DataView view = (DataView)grid.DataSource;
+				Assert.Equal(8, view.Count);
 				Mouse(grid, "OnMouseDown", 1, 2);
 				Mouse(grid, "OnMouseUp", 1, 2);
 				Assert.Equal(8, view.Count);
@@ -123,6 +126,39 @@ namespace CustomizedDataGrid.Tests
 				Mouse(grid, "OnMouseUp", 1, 0);
 				Assert.Equal(7, view.Count);
 				Assert.Equal("Confections", view[1]["CategoryName"]);
+			}
+		}
+
+		[Fact]
+		public void RadioColumnRaisesClickOnceToItsHandlersAndNoneWithout()
+		{
+			DataTable table = new DataTable("Table");
+			table.Columns.Add("Name", typeof(string));
+			table.Columns.Add("Report", typeof(string));
+			table.Rows.Add("a", "N");
+			DataGridTableStyle style = new DataGridTableStyle();
+			style.MappingName = "Table";
+			DataGridTextBoxColumn name = new DataGridTextBoxColumn();
+			name.MappingName = "Name";
+			style.GridColumnStyles.Add(name);
+			RadioButtonColumnStyle radio = new RadioButtonColumnStyle();
+			radio.MappingName = "Report";
+			style.GridColumnStyles.Add(radio);
+			using (Form form = new Form())
+			{
+				DataGrid grid = new DataGrid();
+				form.Controls.Add(grid);
+				grid.TableStyles.Add(style);
+				grid.DataSource = table;
+				form.Show();
+				Mouse(grid, "OnMouseDown", 0, 1);
+
+				style.GridColumnStyles.Remove(radio);
+				style.GridColumnStyles.Add(radio);
+				int clicks = 0;
+				radio.Click += e => clicks++;
+				Mouse(grid, "OnMouseDown", 0, 1);
+				Assert.Equal(1, clicks);
 			}
 		}
 
