@@ -100,33 +100,33 @@ Partial Public Class Connect
         Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "OnDisconnection", "")
 
         If mIsUpdate Then
-            Dim fileArp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OutlookAddIn")
-            Directory.CreateDirectory(fileArp)
+            Dim updaterFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OutlookAddIn")
+            Directory.CreateDirectory(updaterFolder)
             Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "IsUpdate='True'", "")
 
             ' File.Copy without the overwrite flag throws when the target exists, so any older
             ' copy is deleted first.
-            If File.Exists(Path.Combine(fileArp, "Update.exe")) Then
-                File.Delete(Path.Combine(fileArp, "Update.exe"))
+            If File.Exists(Path.Combine(updaterFolder, "Update.exe")) Then
+                File.Delete(Path.Combine(updaterFolder, "Update.exe"))
             End If
 
-            If File.Exists(Path.Combine(fileArp, "ICSharpCode.SharpZipLib.dll")) Then
-                File.Delete(Path.Combine(fileArp, "ICSharpCode.SharpZipLib.dll"))
+            If File.Exists(Path.Combine(updaterFolder, "ICSharpCode.SharpZipLib.dll")) Then
+                File.Delete(Path.Combine(updaterFolder, "ICSharpCode.SharpZipLib.dll"))
             End If
 
             Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "Deleted files if exists", "")
 
             ' The updater and its zip library are started from the user's own application data
             ' folder, which other users cannot write, rather than from the add-in's own directory.
-            File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "Update.exe"), Path.Combine(fileArp, "Update.exe"))
+            File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "Update.exe"), Path.Combine(updaterFolder, "Update.exe"))
 
-            File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "ICSharpCode.SharpZipLib.dll"), Path.Combine(fileArp, "ICSharpCode.SharpZipLib.dll"))
+            File.Copy(Path.Combine(My.Application.Info.DirectoryPath, "ICSharpCode.SharpZipLib.dll"), Path.Combine(updaterFolder, "ICSharpCode.SharpZipLib.dll"))
 
             Helper.WriteLog(vbCrLf & DateAndTime.Now & vbCrLf & "files copied on temp location", "")
 
             Dim myProcess As System.Diagnostics.Process
             myProcess = New System.Diagnostics.Process
-            myProcess.StartInfo.FileName = Path.Combine(fileArp, "Update.exe")
+            myProcess.StartInfo.FileName = Path.Combine(updaterFolder, "Update.exe")
             ' URL and date are passed as one space-separated argument line, so a space inside
             ' either value would split it into extra arguments.
             myProcess.StartInfo.Arguments = mURL + " " + mUpdateDate

@@ -613,7 +613,7 @@ Friend Class Helper
         Catch ex As Exception
             ' Errors are logged and swallowed, so callers still return a store name that may not
             ' have been saved.
-            WriteLog(ex.Message.ToCharArray(), "SaveSettingsNew")
+            WriteLog(ex.Message, "SaveSettingsNew")
         Finally
             If (xmlWriter IsNot Nothing) Then
                 xmlWriter.Close()
@@ -796,7 +796,7 @@ Friend Class Helper
 
                 ' The port must parse as an integer, for example "8080". Otherwise CInt throws,
                 ' and nothing here catches it.
-                Dim portM As Integer = Convert.ToInt32(CInt(dt.Rows(0)("ProxyPort")))
+                Dim portM As Integer = CInt(dt.Rows(0)("ProxyPort"))
                 proxyObject = New System.Net.WebProxy(dt.Rows(0)("ProxyServer").ToString(), CInt(dt.Rows(0)("ProxyPort")))
                 proxyObject.Credentials = New System.Net.NetworkCredential(dt.Rows(0)("ProxyUserName").ToString(), dt.Rows(0)("ProxyPassword").ToString())
             End If
