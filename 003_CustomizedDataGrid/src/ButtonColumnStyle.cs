@@ -88,20 +88,17 @@ namespace CustomizedDataGrid
 
 		protected override Size GetPreferredSize(Graphics g, object Value) 
 		{
-            Size arrowButtonSize = new Size(30, 16);
-            return arrowButtonSize;
+            return new Size(30, 16);
 		}
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
 		{
-			Brush b = Brushes.White;
-			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+			g.FillRectangle(Brushes.White, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 		
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
 		{
-			Brush b = Brushes.White;
-			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+			g.FillRectangle(Brushes.White, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
 		protected override void Paint(Graphics g, Rectangle bounds, CurrencyManager source, int rowNum, Brush backBrush, Brush foreBrush, bool alignToRight)
@@ -122,8 +119,7 @@ namespace CustomizedDataGrid
 		/// </summary>
 		private void DrawButton(Graphics g, Bitmap bm, Rectangle bounds, int row)
 		{
-			Brush b = Brushes.White;
-			g.FillRectangle(b, bounds.X, bounds.Y, bounds.Width, bounds.Height);
+			g.FillRectangle(Brushes.White, bounds.X, bounds.Y, bounds.Width, bounds.Height);
 			if(bounds.Width >= bm.Width && bounds.Height >= bm.Height)
 			{
 			g.DrawImage(bm, bounds.Left+(bounds.Width / 2 - bm.Width / 2),bounds.Top);

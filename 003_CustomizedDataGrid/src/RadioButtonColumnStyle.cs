@@ -79,20 +79,17 @@ namespace CustomizedDataGrid
 
 		protected override Size GetPreferredSize(Graphics g, object Value)
 		{
-           Size arrowButtonSize = new Size(75, 16);
-            return arrowButtonSize;
+           return new Size(75, 16);
 		}
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum)
 		{
-			Brush b = Brushes.White;
-			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+			g.FillRectangle(Brushes.White, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, bool AlignToRight)
 		{
-			Brush b = Brushes.White;
-			g.FillRectangle(b, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
+			g.FillRectangle(Brushes.White, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height);
 		}
 
 		protected override void Paint(Graphics g, Rectangle Bounds, CurrencyManager Source, int RowNum, Brush BackBrush, Brush ForeBrush, bool AlignToRight)
